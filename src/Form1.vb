@@ -64,11 +64,14 @@ Public Class Form1
         If vStart = False Then
             vStart = True
             Me.nseg = 0
+            pasounavez = False
         Else
             vStart = False
         End If
         vStartPercFirst = Me.BatteryLife1.BatteryLifePercent
         Me.Timer1.Enabled = True
+        ' Stop before a fall stops Timer2 too, so a new test starts it again.
+        Me.Timer2.Enabled = True
         ' Timing starts one percent below the first reading, so it begins on a percent boundary
         ' rather than partway through a percent.
         Me.vstartforcalc = vStartPercFirst - 1
@@ -107,10 +110,10 @@ Public Class Form1
             Exit Sub
         End If
 
-        ' This is overwritten on every tick while the reading equals vstartforcalc, so it holds
-        ' the last tick seen at that level.
-        If vstartforcalc - currentperc = 0 Then
+        ' Set once, at the first tick seen at vstartforcalc, so the whole fall is timed.
+        If vstartforcalc - currentperc = 0 And pasounavez = False Then
             timeforcalc = Date.Now()
+            pasounavez = True
         End If
 
         If vstartforcalc - currentperc = vPQty Then

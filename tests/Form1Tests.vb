@@ -99,9 +99,8 @@ Public Class Form1Tests
         Open()
         form.Button1.PerformClick()
         SetLevel(49)
-        PumpUntil(Function() False, 0.5)
-        Thread.Sleep(1500)
-        ' 3 % in about 1.5 s after the last tick at 49 % is 0.025 minutes a 3 %, about 1 minute for 100 %.
+        PumpUntil(Function() False, 2)
+        ' 3 % in about 2 s from the first tick at 49 % is 0.011 minutes a percent, about 1 minute for 100 %.
         Assert.Equal("The estimated Battery life (from 0 to 100%) of this battery, working in this conditions is: 1 Mins", CloseBox(Sub() SetLevel(46)))
         Assert.Equal("1 Mins", form.Label4.Text)
         Assert.False(form.Timer1.Enabled)
@@ -125,6 +124,8 @@ Public Class Form1Tests
         form.Button1.PerformClick()
         Assert.Equal("No enough data for calculations.", CloseBox(AddressOf form.Button2.PerformClick))
         Assert.False(form.Timer1.Enabled OrElse form.Timer2.Enabled)
+        form.Button1.PerformClick()
+        Assert.True(form.Timer1.Enabled AndAlso form.Timer2.Enabled)
     End Sub
 
     <Fact>
