@@ -1,4 +1,4 @@
-' One test a job of BattBench (JOBS.md), each through Form1 and Module1 as the program joins them.
+' Tests of BattBench's jobs, each through Form1 and Module1 as the program joins them.
 Public Class Form1Tests
     Implements IDisposable
 
